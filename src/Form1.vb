@@ -126,11 +126,11 @@ Public Class Form1
     ''' </summary>
     Private Sub drawOutline()
         Dim g1 As Graphics = PicBox.CreateGraphics
-        g1.DrawRectangle(Pens.Blue, 0, 0, (rowMax + 4) * cellSize, (colMax + 4) * cellSize)
-        g1.DrawString("^", Me.Font, Brushes.Black, 2 * cellSize, (colMax + 1) * cellSize)
-        g1.DrawString("/|\ENTRANCE", Me.Font, Brushes.Black, 2 * cellSize, (colMax + 1) * cellSize)
-        g1.DrawString("/|\EXIT", Me.Font, Brushes.Black, (rowMax + 1) * cellSize, 1)
-        g1.DrawString("^", Me.Font, Brushes.Black, (rowMax + 1) * cellSize, 0)
+        g1.DrawRectangle(Pens.Blue, 0, 0, (colMax + 4) * cellSize, (rowMax + 4) * cellSize)
+        g1.DrawString("^", Me.Font, Brushes.Black, 2 * cellSize, (rowMax + 1) * cellSize)
+        g1.DrawString("/|\ENTRANCE", Me.Font, Brushes.Black, 2 * cellSize, (rowMax + 1) * cellSize)
+        g1.DrawString("/|\EXIT", Me.Font, Brushes.Black, (colMax + 1) * cellSize, 1)
+        g1.DrawString("^", Me.Font, Brushes.Black, (colMax + 1) * cellSize, 0)
     End Sub
     ''' <summary>
     ''' y and x are pixel offsets, the cell index times cellSize. The grid is shifted two cells
@@ -223,8 +223,7 @@ Public Class Form1
         indexP = path.IndexOf(")")
         indexC = path.IndexOf(",")
 
-        row2 = 0
-        While (row2 >= 0)
+        While (indexC >= 0)
             theString = path.Substring(0, indexP + 1)
             row = theString.Substring(1, indexC)
             col = theString.Substring(indexC + 1, indexP - (indexC + 1))
@@ -238,7 +237,7 @@ Public Class Form1
             Else
                 row2 = theString2.Substring(1, indexC)
             End If
-            If (row2 >= 0) Then
+            If (indexC >= 0) Then
                 col2 = theString2.Substring(indexC + 1, indexP - (indexC + 1))
                 drawLink(row * cellSize, col * cellSize, row2 * cellSize, col2 * cellSize)
             Else
@@ -400,10 +399,10 @@ Public Class Form1
         If (gridErrors <> "") Then
             MessageBox.Show(gridErrors, " ERRORS FOUND: ")
         End If
-        ' The marker starts at column 0 in row YYY = colMax, outside the grid, and enters with the
+        ' The marker starts at column 0 in row YYY = rowMax, outside the grid, and enters with the
         ' first Up.
         XXX = 0
-        YYY = colMax
+        YYY = rowMax
         loadError = False
     End Sub
 
@@ -682,7 +681,7 @@ Public Class Form1
         End If
 
         XXX = 0
-        YYY = colMax
+        YYY = rowMax
         ' When the exit is unreachable, the dozer starts from the reachable cell nearest the exit
         ' corner and carves through to the exit, which joins the two.
         If checkPath(bigRow, bigCol) = False Then
@@ -816,9 +815,9 @@ Public Class Form1
             End If
         Else
 
-            ' Encrypt.Text is read as lines of rowMax + 2 characters: the hex characters followed
+            ' Encrypt.Text is read as lines of colMax + 2 characters: the hex characters followed
             ' by CR LF, with no header line. createMaze removes the header before play.
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (rowMax + 2) + XXX, 1))
+            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
             ' direction records the side the marker entered from, so moving up stores "D". The
             ' follow helpers turn relative to it.
             direction = "D"
@@ -843,7 +842,7 @@ Public Class Form1
                 row = (XXX + 2) * cellSize + (cellSize / 4)
             End If
             g.DrawString("*", Me.Font, Brushes.Red, row, col)
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (rowMax + 2) + XXX, 1))
+            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
             direction = "L"
         End If
     End Sub
@@ -858,13 +857,13 @@ Public Class Form1
         g.DrawString("*", Me.Font, Brushes.White, row, col)
         If D(YYY, XXX) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
-        ElseIf YYY >= colMax - 1 Then
+        ElseIf YYY >= rowMax - 1 Then
             MessageBox.Show("You can't go out there!", " OOPS! ")
         Else
             YYY = YYY + 1
             col = (YYY + 2) * cellSize - (cellSize / 2)
             g.DrawString("*", Me.Font, Brushes.Red, row, col)
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (rowMax + 2) + XXX, 1))
+            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
             direction = "U"
         End If
     End Sub
@@ -886,7 +885,7 @@ Public Class Form1
             row = (XXX + 2) * cellSize + (cellSize / 4)
 
             g.DrawString("*", Me.Font, Brushes.Red, row, col)
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (rowMax + 2) + XXX, 1))
+            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
             direction = "R"
         End If
     End Sub
@@ -1028,7 +1027,7 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The "rows,cols" header is taken from the text boxes, not from rowMax and colMax. Every line
+    ''' The "rows,cols" header is the maze's own size, rowMax and colMax. Every line
     ''' of Encrypt.Text, including the last, must end in CR LF, as the rebuilds in randomMaze_Click
     ''' and tipsyDozer produce.
     ''' </summary>
@@ -1043,7 +1042,7 @@ Public Class Form1
         theLine = Encrypt.Text
         streamWriter = System.IO.File.CreateText(SaveFileDialog1.FileName)
 
-        streamWriter.WriteLine(rowBox.Text & "," & colBox.Text)
+        streamWriter.WriteLine(rowMax & "," & colMax)
         Do Until theLine = ""
             countLines = theLine.IndexOf(ControlChars.Cr)
             streamWriter.WriteLine(theLine.Substring(0, countLines))

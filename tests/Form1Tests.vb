@@ -4,8 +4,8 @@ Public Class Form1Tests
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
     Private ReadOnly form As New drawProject.Form1()
 
-    ' A 3 by 3 maze whose only route winds right, left, then right again to the exit.
-    Private Const Maze As String = "3AC" & vbCrLf & "9A6" & vbCrLf & "3AC" & vbCrLf
+    ' A 2 by 3 maze whose only route goes down again: (1,0) (0,0) (0,1) (1,1) (1,2) (0,2), exit above.
+    Private Const Maze As String = "365" & vbCrLf & "59C" & vbCrLf
 
     Private Function GetF(name As String) As Object
         Return GetType(drawProject.Form1).GetField(name, Flags).GetValue(form)
@@ -49,11 +49,13 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub LoadReadsHeaderAndWalls()
-        Load("3,3" & vbCrLf & Maze)
+        Load("2,3" & vbCrLf & Maze)
         Assert.Equal(Maze, CType(GetF("_Encrypt"), TextBox).Text)
         Assert.Equal({True, True, False, False}, {Wall("L", 0, 0), Wall("U", 0, 0), Wall("R", 0, 0), Wall("D", 0, 0)})
-        Assert.Equal({False, True, True, False}, {Wall("L", 1, 2), Wall("U", 1, 2), Wall("R", 1, 2), Wall("D", 1, 2)})
-        Assert.Equal({3, 0}, {form.YYY, form.XXX})
+        Assert.Equal({False, False, True, True}, {Wall("L", 1, 2), Wall("U", 1, 2), Wall("R", 1, 2), Wall("D", 1, 2)})
+        Assert.Equal({2, 0}, {form.YYY, form.XXX})
+        Press("ButtonUp")
+        Assert.Equal({1, 0}, {form.YYY, form.XXX})
     End Sub
 
     <Fact>
@@ -84,21 +86,21 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub CheatFindsTheDetour()
-        Load("3,3" & vbCrLf & Maze)
+        Load("2,3" & vbCrLf & Maze)
         SetF("shortestLength", 90)
-        form.shortPath(2, 0, "(2,0)", 1, "U")
-        Assert.Equal(10, CInt(GetF("shortestLength")))
-        Assert.Equal("(2,0)(2,1)(2,2)(1,2)(1,1)(1,0)(0,0)(0,1)(0,2)(-1,2)", GetF("shortestPath"))
+        form.shortPath(1, 0, "(1,0)", 1, "U")
+        Assert.Equal(7, CInt(GetF("shortestLength")))
+        Assert.Equal("(1,0)(0,0)(0,1)(1,1)(1,2)(0,2)(-1,2)", GetF("shortestPath"))
     End Sub
 
     <Fact>
     Public Sub ButtonsMoveThroughOpenSidesAndFollowLeftTurns()
-        Load("3,3" & vbCrLf & Maze)
-        For Each b In {"ButtonUp", "ButtonRight", "ButtonRight", "ButtonUp", "ButtonLeft", "ButtonLeft", "ButtonUp", "ButtonDown"}
+        Load("2,3" & vbCrLf & Maze)
+        For Each b In {"ButtonUp", "ButtonUp", "ButtonRight", "ButtonDown", "ButtonRight", "ButtonLeft"}
             Press(b)
         Next
-        Assert.Equal({1, 0}, {form.YYY, form.XXX})
-        Assert.Equal(8, CInt(GetF("countLength")))
+        Assert.Equal({1, 1}, {form.YYY, form.XXX})
+        Assert.Equal(6, CInt(GetF("countLength")))
 
         ' Entered (0,0) heading up: left and straight are walled, so it turns right.
         form.YYY = 0
