@@ -223,6 +223,7 @@ Public Class Form1
         indexP = path.IndexOf(")")
         indexC = path.IndexOf(",")
 
+        row2 = 0
         While (indexC >= 0)
             theString = path.Substring(0, indexP + 1)
             row = theString.Substring(1, indexC)
