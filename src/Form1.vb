@@ -156,6 +156,7 @@ Public Class Form1
         If hex8(hexVal) Then
             g.DrawLine(Pens.Black, x + cellSize, y, x, y)
         End If
+        g.Dispose()
     End Sub
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
         Dim g1 As Graphics
@@ -280,6 +281,7 @@ Public Class Form1
                 D(y, x) = True
             End If
         End If
+        g1.Dispose()
 
     End Sub
     ''' <summary>
@@ -308,6 +310,7 @@ Public Class Form1
                 gridErrors = gridErrors & "Between " & y & "," & x & " " & y + 1 & "," & x & ";"
             End If
         End If
+        g1.Dispose()
     End Sub
     ''' <summary>
     ''' Overwrites all four wall flags of cell (y, x) from one hex character.
@@ -777,6 +780,8 @@ Public Class Form1
 
     End Sub
     Private Sub ButtonUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonUp.Click
+        ' After the exit the marker stays at row -1, where the buttons have nothing to move.
+        If YYY < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
@@ -825,6 +830,7 @@ Public Class Form1
         End If
     End Sub
     Private Sub ButtonRight_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonRight.Click
+        If YYY < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
@@ -849,6 +855,7 @@ Public Class Form1
     End Sub
 
     Private Sub ButtonDown_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonDown.Click
+        If YYY < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
@@ -858,6 +865,7 @@ Public Class Form1
         g.DrawString("*", Me.Font, Brushes.White, row, col)
         If D(YYY, XXX) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
+            g.DrawString("*", Me.Font, Brushes.Red, row, col)
         ElseIf YYY >= rowMax - 1 Then
             MessageBox.Show("You can't go out there!", " OOPS! ")
         Else
@@ -870,6 +878,7 @@ Public Class Form1
     End Sub
 
     Private Sub ButtonLeft_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonLeft.Click
+        If YYY < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
@@ -881,6 +890,7 @@ Public Class Form1
             MessageBox.Show("MUST go in using UP (^)", "ERROR")
         ElseIf L(YYY, XXX) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
+            g.DrawString("*", Me.Font, Brushes.Red, row, col)
         Else
             XXX = XXX - 1
             row = (XXX + 2) * cellSize + (cellSize / 4)
@@ -898,6 +908,7 @@ Public Class Form1
     ''' and the score.
     ''' </summary>
     Private Sub followLeftButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles followLeftButton.Click
+        If YYY < 0 Then Exit Sub
         If YYY >= rowMax Then
             ButtonUp_Click(sender, e)
         ElseIf direction = "L" Then
@@ -952,6 +963,7 @@ Public Class Form1
     ''' left, then back.
     ''' </summary>
     Private Sub followRightButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles followRightButton.Click
+        If YYY < 0 Then Exit Sub
         If YYY >= rowMax Then
             ButtonUp_Click(sender, e)
         ElseIf direction = "L" Then
@@ -1022,6 +1034,7 @@ Public Class Form1
             theLine = streamReader.ReadLine()
             Encrypt.Text = Encrypt.Text & theLine & vbCrLf
         Loop
+        streamReader.Close()
         MessageBox.Show("You may start!", "The maze is loaded...     ")
         createMaze()
 

@@ -109,6 +109,13 @@ Public Class Form1Tests
         Press("followLeftButton")
         Assert.Equal({0, 1}, {form.YYY, form.XXX})
         Assert.Equal("L"c, GetF("direction"))
+
+        ' Taller than wide: a line holds colMax + 2 characters, and Down reaches the bottom row.
+        Load("4,1" & vbCrLf & "5" & vbCrLf & "5" & vbCrLf & "5" & vbCrLf & "5" & vbCrLf)
+        For Each b In {"ButtonUp", "ButtonUp", "ButtonDown"}
+            Press(b)
+        Next
+        Assert.Equal({3, 0}, {form.YYY, form.XXX})
     End Sub
 
     <Fact>
