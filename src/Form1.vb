@@ -66,11 +66,10 @@ Public Class Form1
     ''' offset from "A", so "F" gives 15.
     ''' </summary>
     Function hexValue(ByVal letter As Char) As Integer
-        Dim hexLetter As Integer = Val(Asc(letter)) - Val(65)
-        If (Val(Asc(letter)) >= Val(65)) And (Val(Asc(letter)) <= Val(90)) Then
-            Return (10 + Val(Asc(letter)) - Val(65))
+        If (Asc(letter) >= 65) And (Asc(letter) <= 90) Then
+            Return (10 + Asc(letter) - 65)
         Else
-            Return (Val(Val(letter) - Val("0")))
+            Return Val(letter)
         End If
     End Function
     ''' <summary>
