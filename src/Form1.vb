@@ -219,7 +219,7 @@ Public Class Form1
         Dim row As Integer
         Dim col2 As Integer
         Dim row2 As Integer
-        Dim theString, theString2 As String
+        Dim theString As String
         indexP = path.IndexOf(")")
         indexC = path.IndexOf(",")
 
@@ -231,15 +231,14 @@ Public Class Form1
             path = path.Substring(indexP + 1)
             indexP = path.IndexOf(")")
             indexC = path.IndexOf(",")
-            theString2 = path
 
             If indexC < 0 Then
                 row2 = -1
             Else
-                row2 = theString2.Substring(1, indexC)
+                row2 = path.Substring(1, indexC)
             End If
             If (indexC >= 0) Then
-                col2 = theString2.Substring(indexC + 1, indexP - (indexC + 1))
+                col2 = path.Substring(indexC + 1, indexP - (indexC + 1))
                 drawLink(row * cellSize, col * cellSize, row2 * cellSize, col2 * cellSize)
             Else
                 col2 = -1
