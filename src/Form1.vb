@@ -158,12 +158,10 @@ Public Class Form1
         g.Dispose()
     End Sub
     Private Sub Button1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button1.Click
-        Dim g1 As Graphics
         Dim masterColumn As String
         Dim EndOfLine As Integer
         Dim count As Integer
 
-        g1 = PicBox.CreateGraphics
         drawOutline()
 
         ' The extra vbCrLf gives the last row a line end for the per-row skip below.
@@ -254,7 +252,6 @@ Public Class Form1
     ''' shared wall stands wherever either side had one, whatever the visiting order.
     ''' </summary>
     Private Sub consistantGrid(ByVal y As Integer, ByVal x As Integer)
-        Dim g1 As Graphics = PicBox.CreateGraphics
         If y > 0 Then
             If U(y, x) <> D(y - 1, x) Then
                 D(y - 1, x) = True
@@ -279,7 +276,6 @@ Public Class Form1
                 D(y, x) = True
             End If
         End If
-        g1.Dispose()
 
     End Sub
     ''' <summary>
@@ -287,7 +283,6 @@ Public Class Form1
     ''' one-sided wall is listed once, from the cell that has it.
     ''' </summary>
     Private Sub checkGrid(ByVal y As Integer, ByVal x As Integer, ByRef gridErrors As String)
-        Dim g1 As Graphics = PicBox.CreateGraphics
         If y > 0 Then
             If U(y, x) And Not D(y - 1, x) Then
                 gridErrors = gridErrors & "Between " & y & "," & x & " " & y - 1 & "," & x & ";"
@@ -308,7 +303,6 @@ Public Class Form1
                 gridErrors = gridErrors & "Between " & y & "," & x & " " & y + 1 & "," & x & ";"
             End If
         End If
-        g1.Dispose()
     End Sub
     ''' <summary>
     ''' Overwrites all four wall flags of cell (y, x) from one hex character.
@@ -343,14 +337,12 @@ Public Class Form1
     ''' the arrays change.
     ''' </summary>
     Private Sub createMaze()
-        Dim g1 As Graphics
         Dim masterColumn As String
         Dim EndOfLine As Integer
         Dim EndOfNumbers As Integer
         Dim gridErrors As String
         countLength = 0
 
-        g1 = PicBox.CreateGraphics
         masterColumn = Encrypt.Text & vbCrLf
 
         cellSize = 20
