@@ -775,22 +775,21 @@ Public Class Form1
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
-        ' row holds the horizontal pixel and col the vertical one, because DrawString takes x then
-        ' y. The marker sits a quarter cell in from the cell's left edge and half a cell above its
+        ' The marker sits a quarter cell in from the cell's left edge and half a cell above its
         ' bottom edge.
-        Dim row As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim col As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
 
         ' The white star erases the marker before the move. The red one is drawn at the new place,
         ' or at the old place again if a wall blocks.
-        g.DrawString("*", Me.Font, Brushes.White, row, col)
+        g.DrawString("*", Me.Font, Brushes.White, starX, starY)
         If U(YYY, XXX) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
         Else
             YYY = YYY - 1
-            col = (YYY + 2) * cellSize - (cellSize / 2)
+            starY = (YYY + 2) * cellSize - (cellSize / 2)
         End If
-        g.DrawString("*", Me.Font, Brushes.Red, row, col)
+        g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
         ' Row -1 is reached only through a gap in the top wall of row 0. This is checked before
         ' drawBox, whose text index would be negative here.
         If YYY < 0 Then
@@ -824,10 +823,10 @@ Public Class Form1
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
-        Dim row As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim col As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
 
-        g.DrawString("*", Me.Font, Brushes.White, row, col)
+        g.DrawString("*", Me.Font, Brushes.White, starX, starY)
         ' YYY >= rowMax means the marker is still below the grid, where only Up can move it in.
         If YYY >= rowMax Then
             MessageBox.Show("MUST go in using UP (^)", "ERROR")
@@ -836,9 +835,9 @@ Public Class Form1
                 MessageBox.Show("There is a wall there!", " OOPS! ")
             Else
                 XXX = XXX + 1
-                row = (XXX + 2) * cellSize + (cellSize / 4)
+                starX = (XXX + 2) * cellSize + (cellSize / 4)
             End If
-            g.DrawString("*", Me.Font, Brushes.Red, row, col)
+            g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
             drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
             direction = "L"
         End If
@@ -849,19 +848,19 @@ Public Class Form1
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
-        Dim row As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim col As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
 
-        g.DrawString("*", Me.Font, Brushes.White, row, col)
+        g.DrawString("*", Me.Font, Brushes.White, starX, starY)
         If D(YYY, XXX) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
-            g.DrawString("*", Me.Font, Brushes.Red, row, col)
+            g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
         ElseIf YYY >= rowMax - 1 Then
             MessageBox.Show("You can't go out there!", " OOPS! ")
         Else
             YYY = YYY + 1
-            col = (YYY + 2) * cellSize - (cellSize / 2)
-            g.DrawString("*", Me.Font, Brushes.Red, row, col)
+            starY = (YYY + 2) * cellSize - (cellSize / 2)
+            g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
             drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
             direction = "U"
         End If
@@ -872,20 +871,20 @@ Public Class Form1
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
-        Dim row As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim col As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
 
-        g.DrawString("*", Me.Font, Brushes.White, row, col)
+        g.DrawString("*", Me.Font, Brushes.White, starX, starY)
         If YYY >= rowMax Then
             MessageBox.Show("MUST go in using UP (^)", "ERROR")
         ElseIf L(YYY, XXX) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
-            g.DrawString("*", Me.Font, Brushes.Red, row, col)
+            g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
         Else
             XXX = XXX - 1
-            row = (XXX + 2) * cellSize + (cellSize / 4)
+            starX = (XXX + 2) * cellSize + (cellSize / 4)
 
-            g.DrawString("*", Me.Font, Brushes.Red, row, col)
+            g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
             drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
             direction = "R"
         End If
