@@ -3,8 +3,8 @@
 ''' digit per cell, the same layout the maze files use.
 ''' </summary>
 Public Class Form1
-    Public YYY As Integer
-    Public XXX As Integer
+    Public markerRow As Integer
+    Public markerCol As Integer
     ''' <summary>
     ''' The maze size in cells, replaced by createMaze or randomMaze_Click.
     ''' </summary>
@@ -393,10 +393,10 @@ Public Class Form1
         If (gridErrors <> "") Then
             MessageBox.Show(gridErrors, " ERRORS FOUND: ")
         End If
-        ' The marker starts at column 0 in row YYY = rowMax, outside the grid, and enters with the
-        ' first Up.
-        XXX = 0
-        YYY = rowMax
+        ' The marker starts at column 0 in row markerRow = rowMax, outside the grid, and enters with
+        ' the first Up.
+        markerCol = 0
+        markerRow = rowMax
         loadError = False
     End Sub
 
@@ -674,8 +674,8 @@ Public Class Form1
             MessageBox.Show(gridErrors, " ERRORS FOUND: ")
         End If
 
-        XXX = 0
-        YYY = rowMax
+        markerCol = 0
+        markerRow = rowMax
         ' When the exit is unreachable, the dozer starts from the reachable cell nearest the exit
         ' corner and carves through to the exit, which joins the two.
         If checkPath(bigRow, bigCol) = False Then
@@ -771,28 +771,28 @@ Public Class Form1
     End Sub
     Private Sub ButtonUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonUp.Click
         ' After the exit the marker stays at row -1, where the buttons have nothing to move.
-        If YYY < 0 Then Exit Sub
+        If markerRow < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
         ' The marker sits a quarter cell in from the cell's left edge and half a cell above its
         ' bottom edge.
-        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (markerCol + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (markerRow + 2) * cellSize - (cellSize / 2)
 
         ' The white star erases the marker before the move. The red one is drawn at the new place,
         ' or at the old place again if a wall blocks.
         g.DrawString("*", Me.Font, Brushes.White, starX, starY)
-        If U(YYY, XXX) Then
+        If U(markerRow, markerCol) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
         Else
-            YYY = YYY - 1
-            starY = (YYY + 2) * cellSize - (cellSize / 2)
+            markerRow = markerRow - 1
+            starY = (markerRow + 2) * cellSize - (cellSize / 2)
         End If
         g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
         ' Row -1 is reached only through a gap in the top wall of row 0. This is checked before
         ' drawBox, whose text index would be negative here.
-        If YYY < 0 Then
+        If markerRow < 0 Then
             MessageBox.Show("You took " & countLength & " steps to get out", " You have exited the maze!            ")
             shortestPath = "(" & rowMax - 1 & "," & 0 & ")"
             shortestLength = rowMax * colMax * 10
@@ -812,80 +812,80 @@ Public Class Form1
 
             ' Encrypt.Text is read as lines of colMax + 2 characters: the hex characters followed
             ' by CR LF, with no header line. createMaze removes the header before play.
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
+            drawBox(markerRow * cellSize, markerCol * cellSize, Encrypt.Text.Substring(markerRow * (colMax + 2) + markerCol, 1))
             ' direction records the side the marker entered from, so moving up stores "D". The
             ' follow helpers turn relative to it.
             direction = "D"
         End If
     End Sub
     Private Sub ButtonRight_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonRight.Click
-        If YYY < 0 Then Exit Sub
+        If markerRow < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
-        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (markerCol + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (markerRow + 2) * cellSize - (cellSize / 2)
 
         g.DrawString("*", Me.Font, Brushes.White, starX, starY)
-        ' YYY >= rowMax means the marker is still below the grid, where only Up can move it in.
-        If YYY >= rowMax Then
+        ' markerRow >= rowMax means the marker is still below the grid, where only Up can move it in.
+        If markerRow >= rowMax Then
             MessageBox.Show("MUST go in using UP (^)", "ERROR")
         Else
-            If R(YYY, XXX) Then
+            If R(markerRow, markerCol) Then
                 MessageBox.Show("There is a wall there!", " OOPS! ")
             Else
-                XXX = XXX + 1
-                starX = (XXX + 2) * cellSize + (cellSize / 4)
+                markerCol = markerCol + 1
+                starX = (markerCol + 2) * cellSize + (cellSize / 4)
             End If
             g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
+            drawBox(markerRow * cellSize, markerCol * cellSize, Encrypt.Text.Substring(markerRow * (colMax + 2) + markerCol, 1))
             direction = "L"
         End If
     End Sub
 
     Private Sub ButtonDown_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonDown.Click
-        If YYY < 0 Then Exit Sub
+        If markerRow < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
-        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (markerCol + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (markerRow + 2) * cellSize - (cellSize / 2)
 
         g.DrawString("*", Me.Font, Brushes.White, starX, starY)
-        If D(YYY, XXX) Then
+        If D(markerRow, markerCol) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
             g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
-        ElseIf YYY >= rowMax - 1 Then
+        ElseIf markerRow >= rowMax - 1 Then
             MessageBox.Show("You can't go out there!", " OOPS! ")
         Else
-            YYY = YYY + 1
-            starY = (YYY + 2) * cellSize - (cellSize / 2)
+            markerRow = markerRow + 1
+            starY = (markerRow + 2) * cellSize - (cellSize / 2)
             g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
+            drawBox(markerRow * cellSize, markerCol * cellSize, Encrypt.Text.Substring(markerRow * (colMax + 2) + markerCol, 1))
             direction = "U"
         End If
     End Sub
 
     Private Sub ButtonLeft_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ButtonLeft.Click
-        If YYY < 0 Then Exit Sub
+        If markerRow < 0 Then Exit Sub
         Dim g As Graphics
         g = PicBox.CreateGraphics
         countLength = countLength + 1
-        Dim starX As Integer = (XXX + 2) * cellSize + (cellSize / 4)
-        Dim starY As Integer = (YYY + 2) * cellSize - (cellSize / 2)
+        Dim starX As Integer = (markerCol + 2) * cellSize + (cellSize / 4)
+        Dim starY As Integer = (markerRow + 2) * cellSize - (cellSize / 2)
 
         g.DrawString("*", Me.Font, Brushes.White, starX, starY)
-        If YYY >= rowMax Then
+        If markerRow >= rowMax Then
             MessageBox.Show("MUST go in using UP (^)", "ERROR")
-        ElseIf L(YYY, XXX) Then
+        ElseIf L(markerRow, markerCol) Then
             MessageBox.Show("There is a wall there!", " OOPS! ")
             g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
         Else
-            XXX = XXX - 1
-            starX = (XXX + 2) * cellSize + (cellSize / 4)
+            markerCol = markerCol - 1
+            starX = (markerCol + 2) * cellSize + (cellSize / 4)
 
             g.DrawString("*", Me.Font, Brushes.Red, starX, starY)
-            drawBox(YYY * cellSize, XXX * cellSize, Encrypt.Text.Substring(YYY * (colMax + 2) + XXX, 1))
+            drawBox(markerRow * cellSize, markerCol * cellSize, Encrypt.Text.Substring(markerRow * (colMax + 2) + markerCol, 1))
             direction = "R"
         End If
     End Sub
@@ -897,46 +897,46 @@ Public Class Form1
     ''' and the score.
     ''' </summary>
     Private Sub followLeftButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles followLeftButton.Click
-        If YYY < 0 Then Exit Sub
-        If YYY >= rowMax Then
+        If markerRow < 0 Then Exit Sub
+        If markerRow >= rowMax Then
             ButtonUp_Click(sender, e)
         ElseIf direction = "L" Then
-            If U(YYY, XXX) = False Then
+            If U(markerRow, markerCol) = False Then
                 ButtonUp_Click(sender, e)
-            ElseIf R(YYY, XXX) = False Then
+            ElseIf R(markerRow, markerCol) = False Then
                 ButtonRight_Click(sender, e)
-            ElseIf D(YYY, XXX) = False Then
+            ElseIf D(markerRow, markerCol) = False Then
                 ButtonDown_Click(sender, e)
             Else
                 ButtonLeft_Click(sender, e)
             End If
         ElseIf direction = "U" Then
-            If R(YYY, XXX) = False Then
+            If R(markerRow, markerCol) = False Then
                 ButtonRight_Click(sender, e)
-            ElseIf D(YYY, XXX) = False Then
+            ElseIf D(markerRow, markerCol) = False Then
                 ButtonDown_Click(sender, e)
-            ElseIf L(YYY, XXX) = False Then
+            ElseIf L(markerRow, markerCol) = False Then
                 ButtonLeft_Click(sender, e)
             Else
                 ButtonUp_Click(sender, e)
             End If
 
         ElseIf direction = "D" Then
-            If L(YYY, XXX) = False Then
+            If L(markerRow, markerCol) = False Then
                 ButtonLeft_Click(sender, e)
-            ElseIf U(YYY, XXX) = False Then
+            ElseIf U(markerRow, markerCol) = False Then
                 ButtonUp_Click(sender, e)
-            ElseIf R(YYY, XXX) = False Then
+            ElseIf R(markerRow, markerCol) = False Then
                 ButtonRight_Click(sender, e)
             Else
                 ButtonDown_Click(sender, e)
             End If
         ElseIf direction = "R" Then
-            If D(YYY, XXX) = False Then
+            If D(markerRow, markerCol) = False Then
                 ButtonDown_Click(sender, e)
-            ElseIf L(YYY, XXX) = False Then
+            ElseIf L(markerRow, markerCol) = False Then
                 ButtonLeft_Click(sender, e)
-            ElseIf U(YYY, XXX) = False Then
+            ElseIf U(markerRow, markerCol) = False Then
                 ButtonUp_Click(sender, e)
             Else
                 ButtonRight_Click(sender, e)
@@ -952,36 +952,36 @@ Public Class Form1
     ''' left, then back.
     ''' </summary>
     Private Sub followRightButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles followRightButton.Click
-        If YYY < 0 Then Exit Sub
-        If YYY >= rowMax Then
+        If markerRow < 0 Then Exit Sub
+        If markerRow >= rowMax Then
             ButtonUp_Click(sender, e)
         ElseIf direction = "L" Then
-            If D(YYY, XXX) = False Then
+            If D(markerRow, markerCol) = False Then
                 ButtonDown_Click(sender, e)
-            ElseIf R(YYY, XXX) = False Then
+            ElseIf R(markerRow, markerCol) = False Then
                 ButtonRight_Click(sender, e)
-            ElseIf U(YYY, XXX) = False Then
+            ElseIf U(markerRow, markerCol) = False Then
                 ButtonUp_Click(sender, e)
             Else
                 ButtonLeft_Click(sender, e)
             End If
         ElseIf direction = "U" Then
-            If L(YYY, XXX) = False Then
+            If L(markerRow, markerCol) = False Then
                 ButtonLeft_Click(sender, e)
-            ElseIf D(YYY, XXX) = False Then
+            ElseIf D(markerRow, markerCol) = False Then
                 ButtonDown_Click(sender, e)
-            ElseIf R(YYY, XXX) = False Then
+            ElseIf R(markerRow, markerCol) = False Then
                 ButtonRight_Click(sender, e)
             Else
                 ButtonUp_Click(sender, e)
             End If
 
         ElseIf direction = "D" Then
-            If R(YYY, XXX) = False Then
+            If R(markerRow, markerCol) = False Then
                 ButtonRight_Click(sender, e)
-            ElseIf U(YYY, XXX) = False Then
+            ElseIf U(markerRow, markerCol) = False Then
                 ButtonUp_Click(sender, e)
-            ElseIf L(YYY, XXX) = False Then
+            ElseIf L(markerRow, markerCol) = False Then
                 ButtonLeft_Click(sender, e)
             Else
                 ButtonDown_Click(sender, e)
@@ -989,11 +989,11 @@ Public Class Form1
 
 
         ElseIf direction = "R" Then
-            If U(YYY, XXX) = False Then
+            If U(markerRow, markerCol) = False Then
                 ButtonUp_Click(sender, e)
-            ElseIf L(YYY, XXX) = False Then
+            ElseIf L(markerRow, markerCol) = False Then
                 ButtonLeft_Click(sender, e)
-            ElseIf D(YYY, XXX) = False Then
+            ElseIf D(markerRow, markerCol) = False Then
                 ButtonDown_Click(sender, e)
             Else
                 ButtonRight_Click(sender, e)

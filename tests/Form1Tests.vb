@@ -53,9 +53,9 @@ Public Class Form1Tests
         Assert.Equal(Maze, CType(GetF("_Encrypt"), TextBox).Text)
         Assert.Equal({True, True, False, False}, {Wall("L", 0, 0), Wall("U", 0, 0), Wall("R", 0, 0), Wall("D", 0, 0)})
         Assert.Equal({False, False, True, True}, {Wall("L", 1, 2), Wall("U", 1, 2), Wall("R", 1, 2), Wall("D", 1, 2)})
-        Assert.Equal({2, 0}, {form.YYY, form.XXX})
+        Assert.Equal({2, 0}, {form.markerRow, form.markerCol})
         Press("ButtonUp")
-        Assert.Equal({1, 0}, {form.YYY, form.XXX})
+        Assert.Equal({1, 0}, {form.markerRow, form.markerCol})
     End Sub
 
     <Fact>
@@ -99,15 +99,15 @@ Public Class Form1Tests
         For Each b In {"ButtonUp", "ButtonUp", "ButtonRight", "ButtonDown", "ButtonRight", "ButtonLeft"}
             Press(b)
         Next
-        Assert.Equal({1, 1}, {form.YYY, form.XXX})
+        Assert.Equal({1, 1}, {form.markerRow, form.markerCol})
         Assert.Equal(6, CInt(GetF("countLength")))
 
         ' Entered (0,0) heading up: left and straight are walled, so it turns right.
-        form.YYY = 0
-        form.XXX = 0
+        form.markerRow = 0
+        form.markerCol = 0
         SetF("direction", "D"c)
         Press("followLeftButton")
-        Assert.Equal({0, 1}, {form.YYY, form.XXX})
+        Assert.Equal({0, 1}, {form.markerRow, form.markerCol})
         Assert.Equal("L"c, GetF("direction"))
 
         ' Taller than wide: a line holds colMax + 2 characters, and Down reaches the bottom row.
@@ -115,7 +115,7 @@ Public Class Form1Tests
         For Each b In {"ButtonUp", "ButtonUp", "ButtonDown"}
             Press(b)
         Next
-        Assert.Equal({3, 0}, {form.YYY, form.XXX})
+        Assert.Equal({3, 0}, {form.markerRow, form.markerCol})
     End Sub
 
     <Fact>
